@@ -1,0 +1,24 @@
+using Microsoft.VisualBasic;
+using System;
+using System.Diagnostics;
+using System.Runtime.CompilerServices;
+using System.Windows.Forms;
+using SimulationExam.My;
+
+namespace SimulationExam
+{
+    public partial class frmexam : Form
+    {
+        /// <summary>
+        /// Bridges an EventArgs-typed handler to one expecting DragEventArgs; the step-through
+        /// attribute keeps the debugger out.
+        /// </summary>
+        [DebuggerStepThrough()]
+        private void lbldragtype2ans_DragLeaveForward(object a0, EventArgs a1)
+        {
+            // The cast throws InvalidCastException unless the raised arguments really are
+            // DragEventArgs.
+            lbldragtype2ans_dragleave(RuntimeHelpers.GetObjectValue(a0), (DragEventArgs)a1);
+        }
+    }
+}
