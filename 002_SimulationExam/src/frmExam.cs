@@ -20,5 +20,13 @@ namespace SimulationExam
             // DragEventArgs.
             lbldragtype2ans_dragleave(RuntimeHelpers.GetObjectValue(a0), (DragEventArgs)a1);
         }
+
+        /// <summary>
+        /// The drag has left the label, so nothing may be dropped there.
+        /// </summary>
+        private void lbldragtype2ans_dragleave(object sender, DragEventArgs e)
+        {
+            e.Effect = DragDropEffects.None;
+        }
     }
 }
