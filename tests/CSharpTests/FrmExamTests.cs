@@ -3,6 +3,9 @@ using System.Windows.Forms;
 using SimulationExam;
 using Xunit;
 
+// Windows Forms under Mono is kept to one thread at a time.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
 public class FrmExamTests
 {
     [Fact]
