@@ -28,9 +28,8 @@ Namespace System.Management
 
         Private Shared Function ReadSerial(ByVal block As String) As String
             For Each name In {Path.Combine(block, "device", "serial"), Path.Combine(block, "serial")}
-                If File.Exists(name) AndAlso File.ReadAllText(name).Trim() <> "" Then
-                    Return File.ReadAllText(name).Trim()
-                End If
+                Dim serial = If(File.Exists(name), File.ReadAllText(name).Trim(), "")
+                If serial <> "" Then Return serial
             Next
             Return Nothing
         End Function
