@@ -16,9 +16,8 @@ namespace SimulationExam
         [DebuggerStepThrough()]
         private void lbldragtype2ans_DragLeaveForward(object a0, EventArgs a1)
         {
-            // The cast throws InvalidCastException unless the raised arguments really are
-            // DragEventArgs.
-            lbldragtype2ans_dragleave(RuntimeHelpers.GetObjectValue(a0), (DragEventArgs)a1);
+            // Drag-leave is raised with plain EventArgs, which reach the handler as null.
+            lbldragtype2ans_dragleave(RuntimeHelpers.GetObjectValue(a0), a1 as DragEventArgs);
         }
 
         /// <summary>
@@ -26,7 +25,10 @@ namespace SimulationExam
         /// </summary>
         private void lbldragtype2ans_dragleave(object sender, DragEventArgs e)
         {
-            e.Effect = DragDropEffects.None;
+            if (e != null)
+            {
+                e.Effect = DragDropEffects.None;
+            }
         }
     }
 }

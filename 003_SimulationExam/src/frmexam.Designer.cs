@@ -49,13 +49,13 @@ namespace SimulationExam
         [System.Runtime.CompilerServices.SpecialName, System.Diagnostics.DebuggerStepThrough()]
         private void lbldragtype2ans_DragLeave(object sender, System.EventArgs e)
         {
-            lbldragtype2ans_dragleave(sender, (System.Windows.Forms.DragEventArgs)e);
+            lbldragtype2ans_dragleave(sender, e as System.Windows.Forms.DragEventArgs);
         }
 
         [System.Runtime.CompilerServices.SpecialName, System.Diagnostics.DebuggerStepThrough()]
         private void lbldraganswer2a_DragLeave(object sender, System.EventArgs e)
         {
-            lbldragtype2ans_dragleave(sender, (System.Windows.Forms.DragEventArgs)e);
+            lbldragtype2ans_dragleave(sender, e as System.Windows.Forms.DragEventArgs);
         }
     }
 }

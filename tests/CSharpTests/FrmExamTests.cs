@@ -1,3 +1,4 @@
+using System;
 using System.Reflection;
 using System.Windows.Forms;
 using SimulationExam;
@@ -14,10 +15,12 @@ public class FrmExamTests
         var form = new frmexam();
         foreach (var name in new[] { "lbldragtype2ans", "lbldraganswer2a" })
         {
+            var onDragLeave = typeof(Control).GetMethod("OnDragLeave", BindingFlags.Instance | BindingFlags.NonPublic);
             var e = new DragEventArgs(null, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy);
-            typeof(Control).GetMethod("OnDragLeave", BindingFlags.Instance | BindingFlags.NonPublic)
-                .Invoke(form.Controls[name], new object[] { e });
+            onDragLeave.Invoke(form.Controls[name], new object[] { e });
             Assert.Equal(DragDropEffects.None, e.Effect);
+            // Windows Forms raises DragLeave with plain EventArgs.
+            onDragLeave.Invoke(form.Controls[name], new object[] { EventArgs.Empty });
         }
     }
 }
