@@ -1,9 +1,6 @@
-using Microsoft.VisualBasic;
 using System;
 using System.Diagnostics;
-using System.Runtime.CompilerServices;
 using System.Windows.Forms;
-using SimulationExam.My;
 
 namespace SimulationExam
 {
@@ -14,10 +11,10 @@ namespace SimulationExam
         /// attribute keeps the debugger out.
         /// </summary>
         [DebuggerStepThrough()]
-        private void lbldragtype2ans_DragLeaveForward(object a0, EventArgs a1)
+        private void lbldragtype2ans_DragLeaveForward(object sender, EventArgs e)
         {
             // Drag-leave is raised with plain EventArgs, which reach the handler as null.
-            lbldragtype2ans_dragleave(RuntimeHelpers.GetObjectValue(a0), a1 as DragEventArgs);
+            lbldragtype2ans_dragleave(sender, e as DragEventArgs);
         }
 
         /// <summary>
