@@ -46,13 +46,13 @@ namespace SimulationExam
             this.ResumeLayout(false);
         }
 
-        [System.Runtime.CompilerServices.SpecialName, System.Diagnostics.DebuggerStepThrough()]
+        [System.Diagnostics.DebuggerStepThrough()]
         private void lbldragtype2ans_DragLeave(object sender, System.EventArgs e)
         {
             lbldragtype2ans_dragleave(sender, e as System.Windows.Forms.DragEventArgs);
         }
 
-        [System.Runtime.CompilerServices.SpecialName, System.Diagnostics.DebuggerStepThrough()]
+        [System.Diagnostics.DebuggerStepThrough()]
         private void lbldraganswer2a_DragLeave(object sender, System.EventArgs e)
         {
             lbldragtype2ans_dragleave(sender, e as System.Windows.Forms.DragEventArgs);
