@@ -123,8 +123,7 @@ namespace AxUserCtlSim
             {
                 throw new AxHost.InvalidActiveXStateException("copytofile", AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            string ret = ocx.copytofile();
-            return ret;
+            return ocx.copytofile();
         }
 
         public virtual void InitializeControl()
